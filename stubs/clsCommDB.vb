@@ -144,20 +144,12 @@ Namespace Global.clsCommDB
         ''' use, 2 the folder does not exist, 9 any other failure.
         ''' </summary>
         Public Function pfcCSV_Write_Main() As Boolean
-            mstrCSV_Write_File_Name = ""
             Try
-                Using dlg As New SaveFileDialog
-                    dlg.Title = mstrCSV_Write_Title
-                    dlg.FileName = mstrCSV_Write_Name
-                    dlg.Filter = mstrCSV_Write_Filter
-                    dlg.OverwritePrompt = False
-                    If mstrCSV_Write_Path <> "" AndAlso Directory.Exists(mstrCSV_Write_Path) Then dlg.InitialDirectory = mstrCSV_Write_Path
-                    If dlg.ShowDialog() <> DialogResult.OK Then
-                        mintCSV_Write_Status = 1
-                        Return False
-                    End If
-                    mstrCSV_Write_File_Name = dlg.FileName
-                End Using
+                mstrCSV_Write_File_Name = fncファイル名選択()
+                If mstrCSV_Write_File_Name = "" Then
+                    mintCSV_Write_Status = 1
+                    Return False
+                End If
                 If Not mstrCSV_Write_File_Name.ToUpper.EndsWith(mstrCSV_Write_Filter_Chk.ToUpper) Then
                     mstrCSV_Write_File_Name &= mstrCSV_Write_Filter_Chk
                 End If
@@ -169,8 +161,21 @@ Namespace Global.clsCommDB
             Return mintCSV_Write_Status = 0
         End Function
 
+        ''' <summary>Shows the save dialog; the chosen file name, "" when cancelled.</summary>
+        Protected Overridable Function fncファイル名選択() As String
+            Using dlg As New SaveFileDialog
+                dlg.Title = mstrCSV_Write_Title
+                dlg.FileName = mstrCSV_Write_Name
+                dlg.Filter = mstrCSV_Write_Filter
+                dlg.OverwritePrompt = False
+                If mstrCSV_Write_Path <> "" AndAlso Directory.Exists(mstrCSV_Write_Path) Then dlg.InitialDirectory = mstrCSV_Write_Path
+                If dlg.ShowDialog() <> DialogResult.OK Then Return ""
+                Return dlg.FileName
+            End Using
+        End Function
+
         ''' <summary>The status of a chosen file name, as pfcCSV_Write_Main gives it.</summary>
-        Public Function fncCSV_Write_Status(ByVal strFile As String) As Integer
+        Private Function fncCSV_Write_Status(ByVal strFile As String) As Integer
             If Not Directory.Exists(Path.GetDirectoryName(strFile)) Then Return 2
             If File.Exists(strFile) Then
                 Try
