@@ -25,8 +25,8 @@ Namespace Global.cntFkeyPanel86
         Public Sub New()
             Me.BackColor = Color.Gainsboro
             For intCnt = 1 To 24
-                Dim btn As New Button With {.Tag = intCnt, .Size = New Size(64, 34), .FlatStyle = FlatStyle.Flat}
-                btn.Location = New Point(4 + ((intCnt - 1) Mod 12) * 66, 30 + ((intCnt - 1) \ 12) * 36)
+                Dim btn As New Button With {.Tag = intCnt, .Size = New Size(64, 36), .FlatStyle = FlatStyle.Flat, .TabStop = False}
+                btn.Location = New Point(4 + ((intCnt - 1) Mod 12) * 66, 26 + ((intCnt - 1) \ 12) * 36)
                 AddHandler btn.Click, Sub(s, ev) cntFkey_Down_Chk(CInt(CType(s, Button).Tag))
                 mbtnKey(intCnt) = btn
                 Controls.Add(btn)
