@@ -347,6 +347,8 @@ Partial Public Class mFrmMT2162B
     Private Sub FrmMT2162B_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim intCnt As Integer
 
+        ' Mono raises Shown even when Load has closed the form (a bad screen definition).
+        If gFrmプリント範囲 Is Nothing Then Exit Sub
 
         With gFrmプリント範囲
             ' Handlers must be attached before ShowDialog so events raised while the dialog is

@@ -342,8 +342,12 @@ Module mdlMT2162B
     Public gFrm集計明細 As New Frm集計明細.mFrm集計明細
 
     Public Sub Main()
+        Dim frm As New mFrmMT2162B()
         Application.EnableVisualStyles()
-        Application.Run(New mFrmMT2162B())
+        ' The host form is designed disabled; Mono closes only an enabled form, and a modal loop
+        ' ends when the print-range screen closes it.
+        frm.Enabled = True
+        frm.ShowDialog()
     End Sub
 
     ''' <summary>Opens mcnnMate through the common object when it is closed.</summary>

@@ -55,8 +55,10 @@ Namespace Global.System.Data.OracleClient
         End Sub
 
         Private Function fncCommand() As MySqlCommand
-            ' Oracle reads the ideographic space U+3000 as white space; MariaDB does not.
-            Dim cmd As New MySqlCommand(CommandText.Replace(ChrW(&H3000), " "), Connection.mcnn)
+            ' Oracle reads the ideographic space U+3000 as white space, and a number directly
+            ' followed by a word ("20261231GROUP BY") as two tokens; MariaDB does neither.
+            Dim strSQL = Text.RegularExpressions.Regex.Replace(CommandText.Replace(ChrW(&H3000), " "), "\b(\d+)(?=[A-Za-z_])", "$1 ")
+            Dim cmd As New MySqlCommand(strSQL, Connection.mcnn)
             For Each kv In Parameters
                 cmd.Parameters.AddWithValue(kv.Key, kv.Value)
             Next

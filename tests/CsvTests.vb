@@ -5,6 +5,7 @@ Imports System.IO
 Public Class CsvTests
 
     Private ReadOnly mstrFile As String = Path.Combine(Path.GetTempPath(), "MT2162B_test.csv")
+    Private mstrMsg As String
 
     ''' <summary>Two stores with registers 1-3 and 1-2; sales on days that tell the periods apart (2026/12/10 is a Thursday).</summary>
     Private Sub SalesData(Optional ByVal intCancel As Integer = 0)
@@ -29,6 +30,7 @@ Public Class CsvTests
                        CType(frm.GetType.GetField("rbn2_" & intRadio).GetValue(frm), RadioButton).Checked = True
                        If onScreen IsNot Nothing Then onScreen(frm)
                        frm.CntFP.cntFkey_Down_Chk(8)
+                       mstrMsg = frm.CntFP.mcntFPstrMsg
                    End Sub)
         If Not File.Exists(mstrFile) Then Return Nothing
         Return File.ReadAllLines(mstrFile, Text.Encoding.GetEncoding("Shift_JIS"))
@@ -51,7 +53,7 @@ Public Class CsvTests
         Dim strRows = strLines.Where(Function(s) s <> "" AndAlso Not s.StartsWith("会計") AndAlso Not s.StartsWith("店舗,")).Select(Function(s) String.Join(",", s.Split(","c).Take(6))).ToArray()
         Assert.Equal({"1,本店,1,レジ1,2,3000", "1,本店,2,レジ2,1,3000", "1,本店,3,レジ3,0,0", "1,本店,9999,店舗合計,3,6000",
                       "2,駅前店,1,レジA,0,0", "2,駅前店,2,レジB,0,0", "2,駅前店,9999,店舗合計,0,0", ",店舗合計,9999,全店合計,3,6000"}, strRows)
-        Assert.Contains(Msg(27), gFrmプリント範囲.CntFP.mcntFPstrMsg)
+        Assert.Contains(Msg(27), mstrMsg)
     End Sub
 
     <Theory>
@@ -98,14 +100,14 @@ Public Class CsvTests
         Assert.Null(RunCsv(3, Sub(frm)
                                   frm.chk1_1.Checked = False : frm.chk1_2.Checked = False : frm.chk1_3.Checked = False
                               End Sub))
-        Assert.Equal(Msg(17), gFrmプリント範囲.CntFP.mcntFPstrMsg)
+        Assert.Equal(Msg(17), mstrMsg)
 
         Reset()
         SalesData()
         Assert.Null(RunCsv(3, Sub(frm)
                                   frm.txt店舗From.Text = "3" : frm.txt店舗To.Text = "2"
                               End Sub))
-        Assert.Equal(Msg(17), gFrmプリント範囲.CntFP.mcntFPstrMsg)
+        Assert.Equal(Msg(17), mstrMsg)
 
         Reset()
         Sql("DELETE FROM URTZT WHERE KAISYA = 1")
@@ -114,9 +116,8 @@ Public Class CsvTests
 
         Reset()
         SalesData()
-        CommDB.mstr選択File = ""
-        RunProgram(Sub(frm) frm.CntFP.cntFkey_Down_Chk(8))
-        Assert.Equal(Msg(21), gFrmプリント範囲.CntFP.mcntFPstrMsg)
+        Assert.Null(RunCsv(3, Sub(frm) CommDB.mstr選択File = ""))
+        Assert.Equal(Msg(21), mstrMsg)
     End Sub
 
 End Class

@@ -60,9 +60,9 @@ Friend Module Harness
 
     ''' <summary>
     ''' Starts the program; onScreen runs once the print-range screen is shown, then key 1 (終了)
-    ''' closes it unless onScreen did. Message boxes are answered and their texts kept in Messages.
+    ''' closes it unless onScreen did; the screen is returned. Message boxes are answered and their texts kept in Messages.
     ''' </summary>
-    Public Sub RunProgram(ByVal onScreen As Action(Of mFrmプリント範囲))
+    Public Function RunProgram(ByVal onScreen As Action(Of mFrmプリント範囲)) As mFrmプリント範囲
         Dim exFailed As Exception = Nothing
         Dim frmScreen = gFrmプリント範囲
         AddHandler frmScreen.Frmプリント範囲_ShownGo,
@@ -88,12 +88,13 @@ Friend Module Harness
                              End Sub
         tmr.Start()
         Try
-            Application.Run(New mFrmMT2162B())
+            Main()
         Finally
             tmr.Stop()
         End Try
         If exFailed IsNot Nothing Then Throw New Exception("on the screen: " & exFailed.Message, exFailed)
-    End Sub
+        Return frmScreen
+    End Function
 
     ''' <summary>Runs SQL on the program's database, e.g. to lay down a test's own rows.</summary>
     Public Sub Sql(ByVal ParamArray strSQL() As String)
