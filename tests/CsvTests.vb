@@ -54,6 +54,8 @@ Public Class CsvTests
         Assert.Equal({"1,本店,1,レジ1,2,3000", "1,本店,2,レジ2,1,3000", "1,本店,3,レジ3,0,0", "1,本店,9999,店舗合計,3,6000",
                       "2,駅前店,1,レジA,0,0", "2,駅前店,2,レジB,0,0", "2,駅前店,9999,店舗合計,0,0", ",店舗合計,9999,全店合計,3,6000"}, strRows)
         Assert.Contains(Msg(27), mstrMsg)
+        ' The chosen folder is the next start's CSV path.
+        Assert.Equal(Path.GetDirectoryName(mstrFile), Settings(True).XmlCSV_WRITE_PATHLast)
     End Sub
 
     <Theory>

@@ -12,17 +12,14 @@ Public Class StartTests
                        strTitle = frm.Text
                        strHeader = frm.CntHP.Text
                        blnChecks = frm.chk1_1.Checked And frm.chk1_2.Checked And frm.chk1_3.Checked
-                       gobjCommDB.Xml初期設定.XmlCSV_WRITE_PATH = "/changed"
                    End Sub)
         Assert.Equal("MT2162B会計売上詳細表Ｂ", strTitle)
         Assert.Contains("会計売上詳細表Ｂ", strHeader)
         Assert.Contains("00007", strHeader)
         Assert.True(blnChecks)
         Assert.True(File.Exists(Path.Combine(IniDir, "MT2162B_会計売上詳細表.xml")))
-        ' F1 writes the settings back, with the operator and the last CSV path.
-        Dim x = Settings(True)
-        Assert.Equal("00007", x.Xml担当者)
-        Assert.Equal("/changed", x.XmlCSV_WRITE_PATH)
+        ' F1 writes the settings back.
+        Assert.Equal("00007", Settings(True).Xml担当者)
     End Sub
 
     <Fact>
