@@ -14,6 +14,7 @@ Public Class mFrmRptPrint
     Private mdrw As DataRow             '印刷中の行データ
     Private mfnt As Font                '明細の字
     Private mfntTitle As Font           'タイトルの字
+    Friend ReadOnly mlstPages As New List(Of String)    '描いたページの文字（行は改行、列はタブ区切り）
 
     '位置は 1/100インチ（A4縦 827×1169）
     Private Const C_左 As Integer = 40
@@ -68,6 +69,7 @@ Public Class mFrmRptPrint
 
     Private Sub mdocPrint_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles mdocPrint.BeginPrint
         mintRow = 0
+        mlstPages.Clear()
     End Sub
 
     '================================================================================
@@ -87,12 +89,14 @@ Public Class mFrmRptPrint
         g.Clear(Color.White)
         g.ScaleTransform(2, 2)
         mdrw = gdtbMain.Rows(mintRow)
-        '見出し：タイトル、期間、店舗・レジ
-        g.DrawString(gHeaderTitle, mfntTitle, Brushes.Black, C_左 + C_段幅 * 1.5F, 40, sfC)
-        g.DrawString("P." & (mintRow + 1) & "/" & gdtbMain.Rows.Count, mfnt, Brushes.Black, C_左 + C_段幅 * 3, 40, sfR)
-        g.DrawString("期間：" & strKikan(gintRbnFlag2) & "　" & Format(glngSearchFromS_date, "0000/00/00") & " ～ " &
-                     Format(glngSearchToS_date, "0000/00/00"), mfnt, Brushes.Black, C_左, 80)
-        g.DrawString(fnc店舗レジ名(), mfnt, Brushes.Black, C_左, 100)
+        '見出し：タイトル、頁、期間、店舗・レジ
+        Dim strHead() As String = {gHeaderTitle, "P." & (mintRow + 1) & "/" & gdtbMain.Rows.Count,
+            "期間：" & strKikan(gintRbnFlag2) & "　" & Format(glngSearchFromS_date, "0000/00/00") & " ～ " & Format(glngSearchToS_date, "0000/00/00"),
+            fnc店舗レジ名()}
+        g.DrawString(strHead(0), mfntTitle, Brushes.Black, C_左 + C_段幅 * 1.5F, 40, sfC)
+        g.DrawString(strHead(1), mfnt, Brushes.Black, C_左 + C_段幅 * 3, 40, sfR)
+        g.DrawString(strHead(2), mfnt, Brushes.Black, C_左, 80)
+        g.DrawString(strHead(3), mfnt, Brushes.Black, C_左, 100)
         g.DrawLine(Pens.Black, C_左, 120, C_左 + C_段幅 * 3, 120)
 
         '明細：段ごとに区分見出し(T)、列見出し(H)、明細(D) {種別, 項目名, 値1, 値2, 値3}
@@ -117,6 +121,7 @@ Public Class mFrmRptPrint
             Next
         Next
 
+        mlstPages.Add(String.Join(vbLf, strHead.Concat(lst.SelectMany(Function(l) l).Select(Function(str) String.Join(vbTab, str.Skip(1))))))
         g.Dispose()
         e.Graphics.DrawImage(bmp, 0, 0, C_頁幅, C_頁高)
         bmp.Dispose()

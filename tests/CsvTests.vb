@@ -8,7 +8,7 @@ Public Class CsvTests
     Private mstrMsg As String
 
     ''' <summary>Two stores with registers 1-3 and 1-2; sales on days that tell the periods apart (2026/12/10 is a Thursday).</summary>
-    Private Sub SalesData(Optional ByVal intCancel As Integer = 0)
+    Friend Shared Sub SalesData(Optional ByVal intCancel As Integer = 0)
         Sql("DELETE FROM URTZT WHERE KAISYA = 1", "DELETE FROM URTZM WHERE KAISYA = 1", "DELETE FROM SNAME WHERE KAISYA = 1",
             "DELETE FROM TENPO WHERE KAISYA = 1", "DELETE FROM REGMF WHERE KAISYA = 1", "DELETE FROM SYSTM WHERE KAISYA = 1",
             "INSERT INTO SYSTM VALUES (1, 4, 31)",
