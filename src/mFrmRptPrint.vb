@@ -48,15 +48,20 @@ Public Class mFrmRptPrint
                     pnl.Controls.Add(btn)
                 Next
                 Controls.Add(pnl)
+        End Select
+    End Sub
+
+    ''' <summary>即プリントとPDF書出しは画面が出てから行って閉じる（Mono は Load 中の Close で画面を残す）。</summary>
+    Private Sub mFrmRptPrint_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
+        Select Case gintPrintType
             Case 2 '即プリント（プリンター名が空白なら通常使うプリンター）
                 If gstrPrinterNm <> "" Then mdocPrint.PrinterSettings.PrinterName = gstrPrinterNm
                 mdocPrint.Print()
-                Close()
             Case 3 'PDF書出し
                 Dim objPdf As New PdfExport
                 objPdf.Export(mdocPrint, gobjCommDB.mstrCSV_Write_File_Name)
-                Close()
         End Select
+        If gintPrintType <> 1 Then Close()
     End Sub
 
     Private Sub btn_Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -10,7 +10,8 @@ Public Class ReportTests
     Private mstrMsg As String
 
     ''' <summary>Presses key intKey for the month of 2026/12/10. A report window that opens has its pages'
-    ''' texts kept and is closed; they are returned, Nothing when no window opened.</summary>
+    ''' texts kept, and a preview is closed (print and PDF close by themselves); the texts are returned,
+    ''' Nothing when no window opened.</summary>
     Private Function Run(ByVal intKey As Integer, Optional ByVal onScreen As Action(Of mFrmプリント範囲) = Nothing) As List(Of String)
         Dim lstPages As List(Of String) = Nothing
         Dim tmr As New Timer With {.Interval = 200}
@@ -19,7 +20,7 @@ Public Class ReportTests
                                  If frmRpt Is Nothing Then Return
                                  frmRpt.Refresh()
                                  lstPages = frmRpt.mlstPages.ToList
-                                 frmRpt.Close()
+                                 If gintPrintType = 1 Then frmRpt.Close()
                              End Sub
         RunProgram(Sub(frm)
                        frm.txt日付From.Text = "2026/12/10"
