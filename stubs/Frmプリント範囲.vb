@@ -274,7 +274,7 @@ Namespace Global.Frmプリント範囲
         End Sub
 
         ''' <summary>An accepted key: 13 first takes another operator number; then Frmプリント範囲_Out.</summary>
-        Private Sub subFkey_Down(ByVal intKey As Integer)
+        Public Sub subFkey_Down(ByVal intKey As Integer)
             If Not Fkey(intKey) Then Exit Sub
             Dim lng As Long
             If intKey = C_F担当 AndAlso
