@@ -1,5 +1,4 @@
 ' The register rows FncREGMF_DataTable_Get_1 adds to the report table (needs the database).
-Imports System.IO
 Imports System.Data.OracleClient
 
 Public Class MasterTests
@@ -7,7 +6,7 @@ Public Class MasterTests
 
     ' A company number of these tests only.
     Private Const C_会社 As Integer = 91
-    Private ReadOnly mcnn As New OracleConnection(XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "INI", "共通設定.xml")).Root.Element("Xmlオラクル").Value)
+    Private ReadOnly mcnn As New OracleConnection(Settings().Xmlオラクル)
     Private ReadOnly mobjRegmf As New clsRegmf.mclsRegmf
     Private ReadOnly mdtb As New DataTable
 
