@@ -314,6 +314,8 @@ Partial Public Class mFrmMT2162B
         mstrCommand = Command()
 
         Call subXml_画面定義_Read()
+        ' A bad screen definition has closed the form, and Mono's FormClosed has cleared the objects.
+        If gobjSystm Is Nothing Then Exit Sub
 
         With gobjSystm
             .subシステム_Clear_All()

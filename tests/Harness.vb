@@ -60,7 +60,7 @@ Friend Module Harness
 
     ''' <summary>
     ''' Starts the program; onScreen runs once the print-range screen is shown, then key 1 (終了)
-    ''' closes it unless onScreen did; the screen is returned. Message boxes are answered and their texts kept in Messages.
+    ''' closes it unless onScreen did; the screen is returned, or the program's own exception raised. Message boxes are answered and their texts kept in Messages.
     ''' </summary>
     Public Function RunProgram(ByVal onScreen As Action(Of mFrmプリント範囲)) As mFrmプリント範囲
         Dim exFailed As Exception = Nothing
@@ -86,12 +86,18 @@ Friend Module Harness
                                      End If
                                  Next
                              End Sub
+        ' An exception that the message loop catches would otherwise go unseen.
+        Dim exLoop As Exception = Nothing
+        Dim hdlThread As Threading.ThreadExceptionEventHandler = Sub(s, e) exLoop = If(exLoop, e.Exception)
+        AddHandler Application.ThreadException, hdlThread
         tmr.Start()
         Try
             Main()
         Finally
             tmr.Stop()
+            RemoveHandler Application.ThreadException, hdlThread
         End Try
+        If exLoop IsNot Nothing Then Throw New Exception("in the program: " & exLoop.Message, exLoop)
         If exFailed IsNot Nothing Then Throw New Exception("on the screen: " & exFailed.Message, exFailed)
         Return frmScreen
     End Function
