@@ -232,7 +232,7 @@ Partial Public Class mFrmMT2162B
                     rowFind.Item("VAT_T_TAXABLE_TAX") = CDec(rowFind.Item("VAT_T_TAXABLE_TAX")) + gItemData.decVat_T_Taxable_Tax
                     rowFind.Item("VAT_T_TAXABLE_URIS") = CDec(rowFind.Item("VAT_T_TAXABLE_URIS")) + gItemData.decVat_T_Taxable_Uris
 
-                    rowFind.Item("VAT_N_TAXABLE_URI") = CDec(rowFind.Item("VAT_N_TAXABLE_URI")) + gItemData.decVat_N_Taxable_Uris
+                    rowFind.Item("VAT_N_TAXABLE_URI") = CDec(rowFind.Item("VAT_N_TAXABLE_URI")) + gItemData.decVat_N_Taxable_Uri
                     rowFind.Item("VAT_N_TAXABLE_TAX") = CDec(rowFind.Item("VAT_N_TAXABLE_TAX")) + gItemData.decVat_N_Taxable_Tax
                     rowFind.Item("VAT_N_TAXABLE_URIS") = CDec(rowFind.Item("VAT_N_TAXABLE_URIS")) + gItemData.decVat_N_Taxable_Uris
 

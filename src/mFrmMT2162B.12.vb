@@ -345,6 +345,7 @@ Partial Public Class mFrmMT2162B
                     '個別設定画面呼び出し
                     '-----------------------
                     frmFilter.ShowDialog()
+                    frmFilter.Dispose()
                     '--------------------------
                     'インスタンス削除
                     '--------------------------
@@ -388,6 +389,7 @@ Partial Public Class mFrmMT2162B
                         '---------------------------------------------
                         'プレビュー画面、モーダル表示
                         frmPrint.ShowDialog()
+                        frmPrint.Dispose()
                         frmPrint = Nothing
                     End If
                     '2013/08/02 保留対応 END
@@ -424,6 +426,7 @@ Partial Public Class mFrmMT2162B
                         'プレビュー画面、モーダル表示
                         frmPrint.ShowDialog()
 
+                        frmPrint.Dispose()
                         frmPrint = Nothing
 
                         '----------------------------------------------
@@ -482,6 +485,7 @@ Partial Public Class mFrmMT2162B
                             '---------------------------------------------
                             'プレビュー画面、モーダル表示
                             frmPrint.ShowDialog()
+                            frmPrint.Dispose()
                             frmPrint = Nothing
                             '2013/07/31 END
                         End If

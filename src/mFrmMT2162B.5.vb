@@ -550,6 +550,7 @@ Partial Public Class mFrmMT2162B
             ' An error returns -1, so callers can tell a failed query apart from a query that
             ' found no rows (0).
             intRowCount = -1
+            If drMate IsNot Nothing Then drMate.Close()
             Return intRowCount
         End Try
 

@@ -2299,7 +2299,7 @@ Partial Public Class mFrmMT2162B
             mstrSQL = mstrSQL & "      0  AS GDATA12, "
             mstrSQL = mstrSQL & "      0  AS GDATA13 "
             mstrSQL = mstrSQL & "FROM  URTZT A   "
-            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社
+            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社 & "  AND A.DELDATE = 0 "
             mstrSQL = mstrSQL & "AND A.KUBN  = 91"
             mstrSQL = mstrSQL & "AND A.DKUBN  = 0 "
             Call subWhere＿共通()
@@ -2327,7 +2327,7 @@ Partial Public Class mFrmMT2162B
             mstrSQL = mstrSQL & "      0  AS GDATA12, "
             mstrSQL = mstrSQL & "      0  AS GDATA13 "
             mstrSQL = mstrSQL & "FROM  URTZT A   "
-            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社
+            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社 & "  AND A.DELDATE = 0 "
             mstrSQL = mstrSQL & "AND A.KUBN  = 92"
             mstrSQL = mstrSQL & "AND A.DKUBN  = 0 "
             Call subWhere＿共通()
@@ -2355,7 +2355,7 @@ Partial Public Class mFrmMT2162B
             mstrSQL = mstrSQL & "      0  AS GDATA12, "
             mstrSQL = mstrSQL & "      0  AS GDATA13 "
             mstrSQL = mstrSQL & "FROM  URTZT A   "
-            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社
+            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社 & "  AND A.DELDATE = 0 "
             mstrSQL = mstrSQL & "AND A.KUBN  = 93"
             mstrSQL = mstrSQL & "AND A.DKUBN  = 0 "
             Call subWhere＿共通()
@@ -2383,7 +2383,7 @@ Partial Public Class mFrmMT2162B
             mstrSQL = mstrSQL & "      0  AS GDATA12, "
             mstrSQL = mstrSQL & "      0  AS GDATA13 "
             mstrSQL = mstrSQL & "FROM  URTZT A   "
-            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社
+            mstrSQL = mstrSQL & " WHERE A.KAISYA = " & gintIni会社 & "  AND A.DELDATE = 0 "
             mstrSQL = mstrSQL & "AND A.KUBN  = 94"
             mstrSQL = mstrSQL & "AND A.DKUBN  = 0 "
             Call subWhere＿共通()

@@ -73,16 +73,18 @@ Public Class CsvTests
 
     <Fact>
     Public Sub Csv_Ranges_Levels_AndCancelColumns()
-        ' Only store 2, register lines only; with 999/47 = 1 the 中止/取消 columns are there.
+        ' Only store 2, register lines only; with 999/47 = 1 the 中止/取消 columns are there, and a deleted 中止 is not counted.
         Reset()
         SalesData(1)
+        Sql("INSERT INTO URTZT (KAISYA, DELDATE, TENPO, REGNO, KUBN, DENP, DKUBN, S_DATE, DATA3) VALUES (1, 0, 2, 1, 91, 3, 0, 20261210, 300), (1, 20261211, 2, 1, 91, 4, 0, 20261210, 500)")
         Dim strLines = RunCsv(5, Sub(frm)
                                      frm.txt店舗From.Text = "2" : frm.txt店舗To.Text = "2"
                                      frm.chk1_2.Checked = False : frm.chk1_3.Checked = False
                                  End Sub)
-        Assert.Contains("中止(売上)_回数", strLines.First(Function(s) s.StartsWith("店舗,")))
+        Dim intCancel = Array.IndexOf(strLines.First(Function(s) s.StartsWith("店舗,")).Split(","c), "中止(売上)_回数")
         Assert.Equal(2, strLines.Count(Function(s) s.StartsWith("2,")))
         Assert.Equal(9000D, CDec(Line(strLines, "2,駅前店,1,")(5)))
+        Assert.Equal({"1", "300"}, Line(strLines, "2,駅前店,1,").Skip(intCancel).Take(2))
         Assert.DoesNotContain(strLines, Function(s) s.StartsWith("1,") OrElse s.Contains("店舗合計"))
     End Sub
 
