@@ -8,7 +8,7 @@ Public Class FrmMT2162B_設定
     Const F中止 As Integer = 3
     Const F実行 As Integer = 12
 
-    Private Sub FrmMT2401_設定_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+    Private Sub FrmMT2162B_設定_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
 
         Me.CntHP.mcntHP_Init()
         Me.CntFP.mcntFP_Init()
@@ -22,20 +22,20 @@ Public Class FrmMT2162B_設定
             .CntFP.mcntFPintF_FUNC(F中止) = True
             .CntFP.mcntFPintF_FUNC(F実行) = True
 
-            .CntFP.mcntFPstrL_NAME(1) = "F1"
-            .CntFP.mcntFPstrB_NAME(1) = "終了"
-            .CntFP.mcntFPcolBColor(1) = Color.LightCoral
-            .CntFP.mcntFPcolFColor(1) = Color.Black
+            .CntFP.mcntFPstrL_NAME(F終了) = "F1"
+            .CntFP.mcntFPstrB_NAME(F終了) = "終了"
+            .CntFP.mcntFPcolBColor(F終了) = Color.LightCoral
+            .CntFP.mcntFPcolFColor(F終了) = Color.Black
 
-            .CntFP.mcntFPstrL_NAME(3) = "F3"
-            .CntFP.mcntFPstrB_NAME(3) = "中止"
-            .CntFP.mcntFPcolBColor(3) = Color.LightPink
-            .CntFP.mcntFPcolFColor(3) = Color.Red
+            .CntFP.mcntFPstrL_NAME(F中止) = "F3"
+            .CntFP.mcntFPstrB_NAME(F中止) = "中止"
+            .CntFP.mcntFPcolBColor(F中止) = Color.LightPink
+            .CntFP.mcntFPcolFColor(F中止) = Color.Red
 
-            .CntFP.mcntFPstrL_NAME(12) = "F12"
-            .CntFP.mcntFPstrB_NAME(12) = "実行"
-            .CntFP.mcntFPcolBColor(12) = Color.WhiteSmoke
-            .CntFP.mcntFPcolFColor(12) = Color.DarkGreen
+            .CntFP.mcntFPstrL_NAME(F実行) = "F12"
+            .CntFP.mcntFPstrB_NAME(F実行) = "実行"
+            .CntFP.mcntFPcolBColor(F実行) = Color.WhiteSmoke
+            .CntFP.mcntFPcolFColor(F実行) = Color.DarkGreen
 
 
         End With
@@ -50,11 +50,10 @@ Public Class FrmMT2162B_設定
         Call sub処理開始()
     End Sub
 
-    Private Sub FrmMT2401_設定_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        ' Keys.F1 is 112 and Keys.F12 is 123, so KeyCode - 1 - 110 maps F1..F12 to 1..12, the same
-        ' numbers the function-key panel uses.
-        If e.KeyCode >= 112 And e.KeyCode <= 123 Then
-            Me.CntFP.cntFkey_Down_Chk(e.KeyCode - F終了 - 110)
+    Private Sub FrmMT2162B_設定_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        ' Maps F1..F12 to 1..12, the same numbers the function-key panel uses.
+        If e.KeyCode >= Keys.F1 And e.KeyCode <= Keys.F12 Then
+            Me.CntFP.cntFkey_Down_Chk(e.KeyCode - Keys.F1 + 1)
         Else : Exit Sub
         End If
     End Sub
