@@ -474,7 +474,7 @@ Partial Public Class mFrmMT2162B
         ' processing store fixes both bounds to that store. A From of 0 with a To of 99999 or more
         ' leaves the globals as they were. The text boxes must hold numbers, because CLng throws
         ' on empty or non-numeric text.
-        If gudt項目Data(1).mintFlag = 1 Then  '選択あり
+        If gudt項目Data(C_店舗).mintFlag = 1 Then  '選択あり
 
             If gintIni処理店舗 = 99999 Then   '全店の場合
                 '既に、ユーザーが選択条件入力画面で入力している場合は

@@ -338,10 +338,10 @@ Partial Public Class mFrmMT2162B
 
     Private Sub gFrmプリント範囲_ShownGo()
 
-        ' Runs when the dialog raises ShownGo. For a 処理店舗 other than 99999 it clears item 1's
-        ' mintToTxtFlag and selects the year-month From text, so typing replaces it.
+        ' Runs when the dialog raises ShownGo. For a 処理店舗 other than 99999 it clears the store
+        ' item's mintToTxtFlag and selects the year-month From text, so typing replaces it.
         If gintIni処理店舗 <> 99999 Then
-            gFrmプリント範囲.gudt項目Data(1).mintToTxtFlag = 0
+            gFrmプリント範囲.gudt項目Data(C_店舗).mintToTxtFlag = 0
             gFrmプリント範囲.txt年月From.SelectAll()
         End If
 
@@ -405,10 +405,10 @@ Partial Public Class mFrmMT2162B
             .CntHP.mcntHP_NAME(7) = "担当者:"
             .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "####0")
 
-            ' C_担当者 is 11, so a printer name from the screen definition goes into header slot 11.
-            ' When it is blank, that slot is left as set by mcntHP_Init.
+            ' A printer name from the screen definition goes into header slot 11. When it is blank,
+            ' that slot is left as set by mcntHP_Init.
             If Len(mXml画面定義.Xmlプリンター.Trim) > 0 Then
-                .CntHP.mcntHP_NAME(C_担当者) = mXml画面定義.Xmlプリンター
+                .CntHP.mcntHP_NAME(11) = mXml画面定義.Xmlプリンター
             End If
 
             .CntHP.mcntHP_Disp()
@@ -447,31 +447,31 @@ Partial Public Class mFrmMT2162B
 
             ' These are set after the panel was drawn from mcntFPintF_FUNC. F3, F13 and F17 become
             ' True in Fkey even though their panel flags were left False above.
-            .Fkey(1) = True
-            .Fkey(3) = True
-            .Fkey(5) = True
-            .Fkey(6) = True
-            .Fkey(7) = True
-            .Fkey(8) = True
+            .Fkey(C_F終了) = True
+            .Fkey(C_F中止) = True
+            .Fkey(C_F印刷) = True
+            .Fkey(C_F即印刷) = True
+            .Fkey(C_FＰＤＦ) = True
+            .Fkey(C_FＣＳＶ) = True
 
-            .Fkey(13) = True
-            .Fkey(17) = True
+            .Fkey(C_F担当) = True
+            .Fkey(C_F設定) = True
 
             .subFkey_Function()
 
             '全店表示制御 IF5689 2012/07/26 START
             If gintIni処理店舗 = 99999 Then
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm1_Chk = True
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm2_Chk = True
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm3_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm3_Chk = True
             Else
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm1_Chk = True
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm2_Chk = True
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm3_Chk = False
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm3_Chk = False
             End If
             '全店表示制御 IF5689 2012/07/26 END
 
-            .gudtラジオボックス項目Data(1).mblnchkNm1_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ1).mblnchkNm1_Chk = True
 
             ' Must run before ShowDialog so the report type chosen from the command data is
             ' already set when the dialog opens.
@@ -495,35 +495,35 @@ Partial Public Class mFrmMT2162B
 
         '帳票選択モード
         With gFrmプリント範囲
-            ' Only when radio item 2's mintFlag equals C_ラジオ1 is the report type taken from the
-            ' first command value.
-            If .gudtラジオボックス項目Data(2).mintFlag = C_ラジオ1 Then
+            ' Only when radio group 2 is in use (mintFlag 1) is the report type taken from the first
+            ' command value.
+            If .gudtラジオボックス項目Data(C_ラジオ2).mintFlag = 1 Then
                 ' Comparing a String with Nothing is also True for "", so an empty value takes
                 ' this branch.
                 If gudtCommandData(1).mstrConnand = Nothing Then
-                    .gudtラジオボックス項目Data(2).mblnchkNm6_Chk = True
+                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                 ElseIf IsNumeric(gudtCommandData(1).mstrConnand) = False Then
-                    .gudtラジオボックス項目Data(2).mblnchkNm6_Chk = True
+                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                 ElseIf CInt(gudtCommandData(1).mstrConnand) = 0 Then
-                    .gudtラジオボックス項目Data(2).mblnchkNm6_Chk = True
+                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                 Else
                     ' CInt rounds a numeric string to the nearest even integer on .5, e.g. "2.5"
                     ' gives 2 and "3.5" gives 4.
                     Select Case CInt(gudtCommandData(1).mstrConnand)
                         Case 1
-                            .gudtラジオボックス項目Data(2).mblnchkNm1_Chk = True '売上一覧表
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm1_Chk = True '売上一覧表
                         Case 2
-                            .gudtラジオボックス項目Data(2).mblnchkNm2_Chk = True '売上推移表
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm2_Chk = True '売上推移表
                         Case 3
-                            .gudtラジオボックス項目Data(2).mblnchkNm3_Chk = True '売上原価表
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm3_Chk = True '売上原価表
                         Case 4
-                            .gudtラジオボックス項目Data(2).mblnchkNm4_Chk = True '粗利一覧表
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm4_Chk = True '粗利一覧表
                         Case 5
-                            .gudtラジオボックス項目Data(2).mblnchkNm5_Chk = True '荒利構成比表
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm5_Chk = True '荒利構成比表
                         Case 6
-                            .gudtラジオボックス項目Data(2).mblnchkNm6_Chk = True '割戻充填率
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True '割戻充填率
                         Case Else
-                            .gudtラジオボックス項目Data(2).mblnchkNm6_Chk = True '割戻充填率
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True '割戻充填率
                     End Select
                 End If
 

@@ -330,8 +330,7 @@ Partial Public Class mFrmMT2162B
                 gintRbnFlag2 = 6
             End If
 
-            ' e is the button code. C_F設定 opens the settings screen, 1 closes, 5 previews, 6
-            ' prints, 7 writes a PDF and 8 writes a CSV.
+            ' e is the key number: settings, end, preview, print at once, PDF or CSV.
             Select Case e
                 Case C_F設定 '設定ボタン
                     '-------------------------------
@@ -355,7 +354,7 @@ Partial Public Class mFrmMT2162B
                     '--------------------------
                     .CntFP.cntsubFP_Disp(1)
 
-                Case 1 '閉じるボタン
+                Case C_F終了 '閉じるボタン
                     '----------------------------------------------
                     '担当者を退避
                     '----------------------------------------------
@@ -366,7 +365,7 @@ Partial Public Class mFrmMT2162B
                     .Close()
                     ' Both the print range form and this form are closed.
                     Me.Close()
-                Case 5 'プレビューボタン
+                Case C_F印刷 'プレビューボタン
 
                     '----------------------------
                     '実行条件チェック
@@ -394,7 +393,7 @@ Partial Public Class mFrmMT2162B
                     End If
                     '2013/08/02 保留対応 END
 
-                Case 6 'プリントボタン
+                Case C_F即印刷 'プリントボタン
                     '----------------------------
                     '実行条件チェック
                     '----------------------------
@@ -443,7 +442,7 @@ Partial Public Class mFrmMT2162B
                     End If
                     '2013/08/02 保留対応 END
 
-                Case 7 'PDF出力ボタン
+                Case C_FＰＤＦ 'PDF出力ボタン
                     '----------------------------
                     '実行条件チェック
                     '----------------------------
@@ -492,7 +491,7 @@ Partial Public Class mFrmMT2162B
                     End If
                     '2013/08/02 保留対応 END
 
-                Case 8 'CSV出力ボタン
+                Case C_FＣＳＶ 'CSV出力ボタン
                     '----------------------------
                     '実行条件チェック
                     '----------------------------
@@ -527,13 +526,13 @@ Partial Public Class mFrmMT2162B
     '
     Private Function fnc実行条件チェック() As Boolean
         ' This returns True unless an error is showing or none of the chk1_1 to chk1_3 boxes is
-        ' checked. Both failures show message C_F設定 and stop the button action.
+        ' checked. Both failures show message 17 and stop the button action.
         fnc実行条件チェック = True 'デフォルト
         With gFrmプリント範囲
             If .mblnERR_On Then 'エラー表示がある場合
                 '実行不可
                 With gobjCommDB
-                    If .FncGET_MSG(C_F設定, C_F設定) Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
+                    If .FncGET_MSG(17, 17) Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                 End With
                 gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                 fnc実行条件チェック = False
@@ -542,7 +541,7 @@ Partial Public Class mFrmMT2162B
             ' At least one of the three checkboxes must be checked before any output is produced.
             If .chk1_1.Checked = False And .chk1_2.Checked = False And .chk1_3.Checked = False Then
                 With gobjCommDB
-                    If .FncGET_MSG(C_F設定, C_F設定) Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
+                    If .FncGET_MSG(17, 17) Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                 End With
                 gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                 fnc実行条件チェック = False

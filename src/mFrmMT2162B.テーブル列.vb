@@ -62,11 +62,8 @@ Partial Public Class mFrmMT2162B
         gdtbMain.Columns.Add("TEN_10_KIN", GetType(Decimal))
         gdtbMain.Columns("TEN_10_KIN").DefaultValue = 0
         ' The loop names tender columns 11 to 20, e.g. i = 11 gives "TEN_11_KAI" and "TEN_11_KIN".
-        ' The "00" format changes nothing here because every i is already two digits. If C_担当者
-        ' were lowered to 10, it would build "TEN_10_KAI" a second time and Add would throw
-        ' DuplicateNameException. Values below 10 would give padded names such as "TEN_09_KAI",
-        ' which sit beside "TEN_9_KAI" rather than matching it.
-        For i As Integer = C_担当者 To 20
+        ' The "00" format changes nothing here because every i is already two digits.
+        For i As Integer = 11 To 20
             Dim strKaisuu As String = "TEN_" & Format(i, "00") & "_KAI"
             Dim strKin As String = "TEN_" & Format(i, "00") & "_KIN"
             ' Add returns the new column, so setting DefaultValue on its result is the same as the

@@ -164,15 +164,14 @@ Partial Public Class mFrmMT2162B
             gstrTen_7_Nm = fnc名称取得(7, 7)
             gstrTen_8_Nm = fnc名称取得(7, 8)
             gstrTen_9_Nm = fnc名称取得(7, 9)
-            ' C_得意先 is 10, so this fetches code 10 like the numbered lines around it.
-            gstrTen_10_Nm = fnc名称取得(7, Me.C_得意先)
-            gstrTen_11_Nm = fnc名称取得(7, Me.C_担当者)
+            gstrTen_10_Nm = fnc名称取得(7, 10)
+            gstrTen_11_Nm = fnc名称取得(7, 11)
             gstrTen_12_Nm = fnc名称取得(7, 12)
             gstrTen_13_Nm = fnc名称取得(7, 13)
-            gstrTen_14_Nm = fnc名称取得(7, Me.C_レポート)
-            gstrTen_15_Nm = fnc名称取得(7, Me.C_レジ)
+            gstrTen_14_Nm = fnc名称取得(7, 14)
+            gstrTen_15_Nm = fnc名称取得(7, 15)
             gstrTen_16_Nm = fnc名称取得(7, 16)
-            gstrTen_17_Nm = fnc名称取得(7, Me.C_F設定)
+            gstrTen_17_Nm = fnc名称取得(7, 17)
             gstrTen_18_Nm = fnc名称取得(7, 18)
             gstrTen_19_Nm = fnc名称取得(7, 19)
             gstrTen_20_Nm = fnc名称取得(7, 20)
@@ -186,7 +185,7 @@ Partial Public Class mFrmMT2162B
             gstrNyk_7_Nm = fnc名称取得(23, 7)
             gstrNyk_8_Nm = fnc名称取得(23, 8)
             gstrNyk_9_Nm = fnc名称取得(23, 9)
-            gstrNyk_10_Nm = fnc名称取得(23, Me.C_得意先)
+            gstrNyk_10_Nm = fnc名称取得(23, 10)
             '出库名称
             gstrSyk_1_Nm = fnc名称取得(24, 1)
             gstrSyk_2_Nm = fnc名称取得(24, 2)
@@ -197,7 +196,7 @@ Partial Public Class mFrmMT2162B
             gstrSyk_7_Nm = fnc名称取得(24, 7)
             gstrSyk_8_Nm = fnc名称取得(24, 8)
             gstrSyk_9_Nm = fnc名称取得(24, 9)
-            gstrSyk_10_Nm = fnc名称取得(24, Me.C_得意先)
+            gstrSyk_10_Nm = fnc名称取得(24, 10)
 
             ' Values outside 1 to 6 gather no figures, and the table stays empty apart from any
             ' register rows loaded above.

@@ -50,15 +50,14 @@ Partial Public Class mFrmMT2162B
         gudt項目Data(index).mintTabStop = CInt(strData(7))                                      'TABストップ
         gudt項目Data(index).mintHome = CInt(strData(8))                                         '起動画面
         gudt項目Data(index).mintOrder = CInt(strData(9))                                        '印字順序
-        ' The named constants are only column positions in strData: 10, 11, 14, 15 and 17.
-        gudt項目Data(index).mintNoteFlag = CInt(strData(C_得意先))                              'マスタ存在チェック
-        gudt項目Data(index).mstrNoteContents = CStr(strData(C_担当者))                          '適合マスタ名称
+        gudt項目Data(index).mintNoteFlag = CInt(strData(10))                              'マスタ存在チェック
+        gudt項目Data(index).mstrNoteContents = CStr(strData(11))                          '適合マスタ名称
         gudt項目Data(index).mintToTxtFlag = CInt(strData(12))
         gudt項目Data(index).mlngInitFrom = CLng(strData(13))                                    '初期値From
-        gudt項目Data(index).mlngInitTo = CLng(strData(C_レポート))                              '初期値To
-        gudt項目Data(index).mintNnsMaxByte = CInt(strData(C_レジ))                              '最大バイト数
+        gudt項目Data(index).mlngInitTo = CLng(strData(14))                              '初期値To
+        gudt項目Data(index).mintNnsMaxByte = CInt(strData(15))                              '最大バイト数
         gudt項目Data(index).mintCopyFlag = CInt(strData(16))                                    'Copy機能({0：コピー項目対象外 1：コピー項目対象 }
-        gudt項目Data(index).mstrMemo1 = CStr(strData(C_F設定))                                  '備考1(リスト用)
+        gudt項目Data(index).mstrMemo1 = CStr(strData(17))                                  '備考1(リスト用)
         gudt項目Data(index).mstrMemo2 = CStr(strData(18))                                       '備考2
 
     End Sub

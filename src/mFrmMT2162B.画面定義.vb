@@ -150,31 +150,31 @@ Partial Public Class mFrmMT2162B
 		sub各項目定義変換処理(strData, 0)
 
 		strData = Split(mXml画面定義.Xml店舗, ",")
-		sub各項目定義変換処理(strData, 1)
+		sub各項目定義変換処理(strData, C_店舗)
 
 		strData = Split(mXml画面定義.Xml年月, ",")
-		sub各項目定義変換処理(strData, 2)
+		sub各項目定義変換処理(strData, C_年月)
 
 		strData = Split(mXml画面定義.Xml日付, ",")
-		sub各項目定義変換処理(strData, 3)
+		sub各項目定義変換処理(strData, C_日付)
 
 		strData = Split(mXml画面定義.Xml大分類, ",")
-		sub各項目定義変換処理(strData, 4)
+		sub各項目定義変換処理(strData, C_大分)
 
 		strData = Split(mXml画面定義.Xml分類, ",")
-		sub各項目定義変換処理(strData, 5)
+		sub各項目定義変換処理(strData, C_分類)
 
 		strData = Split(mXml画面定義.Xml部門, ",")
-		sub各項目定義変換処理(strData, 6)
+		sub各項目定義変換処理(strData, C_部門)
 
 		strData = Split(mXml画面定義.Xml仕入先, ",")
-		sub各項目定義変換処理(strData, 7)
+		sub各項目定義変換処理(strData, C_仕入先)
 
 		strData = Split(mXml画面定義.Xmlメーカー, ",")
-		sub各項目定義変換処理(strData, 8)
+		sub各項目定義変換処理(strData, C_メーカー)
 
 		strData = Split(mXml画面定義.Xml商品, ",")
-		sub各項目定義変換処理(strData, 9)
+		sub各項目定義変換処理(strData, C_商品)
 
 		strData = Split(mXml画面定義.Xml得意先, ",")
 		sub各項目定義変換処理(strData, C_得意先)
@@ -183,10 +183,10 @@ Partial Public Class mFrmMT2162B
 		sub各項目定義変換処理(strData, C_担当者)
 
 		strData = Split(mXml画面定義.Xmlクラス, ",")
-		sub各項目定義変換処理(strData, 12)
+		sub各項目定義変換処理(strData, C_クラス)
 
 		strData = Split(mXml画面定義.Xml委託, ",")
-		sub各項目定義変換処理(strData, 13)
+		sub各項目定義変換処理(strData, C_委託)
 
 		strData = Split(mXml画面定義.Xmlレポート, ",")
 		sub各項目定義変換処理(strData, C_レポート)
@@ -195,28 +195,28 @@ Partial Public Class mFrmMT2162B
 		sub各項目定義変換処理(strData, C_レジ)
 
 		strData = Split(mXml画面定義.Xmlチェック1, ",")
-		subチェックボックス定義変換処理(strData, 1)
+		subチェックボックス定義変換処理(strData, C_チェック1)
 
 		strData = Split(mXml画面定義.Xmlチェック2, ",")
-		subチェックボックス定義変換処理(strData, 2)
+		subチェックボックス定義変換処理(strData, C_チェック2)
 
 		strData = Split(mXml画面定義.Xmlラジオ1, ",")
-		subラジオボックス定義変換処理(strData, 1)
+		subラジオボックス定義変換処理(strData, C_ラジオ1)
 
 		strData = Split(mXml画面定義.Xmlラジオ2, ",")
-		subラジオボックス定義変換処理(strData, 2)
+		subラジオボックス定義変換処理(strData, C_ラジオ2)
 
 		strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
-		sub帳票ヘッダー項目定義変換処理(strData, 1)
+		sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー1)
 
 		strData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-		sub帳票ヘッダー項目定義変換処理(strData, 2)
+		sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー2)
 
 		strData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-		sub帳票ヘッダー項目定義変換処理(strData, 3)
+		sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー3)
 
 		strData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-		sub帳票ヘッダー項目定義変換処理(strData, 4)
+		sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー4)
 
 		gstrPrinterNm = mXml画面定義.Xmlプリンター
 
@@ -270,14 +270,14 @@ Partial Public Class mFrmMT2162B
 			.mstrHeaderNm7 = strData(7)
 			.mstrHeaderNm8 = strData(8)
 			.mstrHeaderNm9 = strData(9)
-			.mstrHeaderNm10 = strData(C_得意先)
-			.mstrHeaderNm11 = strData(C_担当者)
+			.mstrHeaderNm10 = strData(10)
+			.mstrHeaderNm11 = strData(11)
 			.mstrHeaderNm12 = strData(12)
 			.mstrHeaderNm13 = strData(13)
-			.mstrHeaderNm14 = strData(C_レポート)
-			.mstrHeaderNm15 = strData(C_レジ)
+			.mstrHeaderNm14 = strData(14)
+			.mstrHeaderNm15 = strData(15)
 			.mstrHeaderNm16 = strData(16)
-			.mstrHeaderNm17 = strData(C_F設定)
+			.mstrHeaderNm17 = strData(17)
 			.mstrHeaderNm18 = strData(18)
 			.mstrHeaderNm19 = strData(19)
 			.mstrHeaderNm20 = strData(20)
@@ -315,14 +315,14 @@ Partial Public Class mFrmMT2162B
 			.mblnchkNm1Flag = CBool(strData(7))
 			.mintchkNm1_X = CInt(strData(8))
 			.mintchkNm1_Y = CInt(strData(9))
-			.mstrchkNm1 = strData(C_得意先)
-			.mblnchkNm2Flag = CBool(strData(C_担当者))
+			.mstrchkNm1 = strData(10)
+			.mblnchkNm2Flag = CBool(strData(11))
 			.mintchkNm2_X = CInt(strData(12))
 			.mintchkNm2_Y = CInt(strData(13))
-			.mstrchkNm2 = strData(C_レポート)
-			.mblnchkNm3Flag = CBool(strData(C_レジ))
+			.mstrchkNm2 = strData(14)
+			.mblnchkNm3Flag = CBool(strData(15))
 			.mintchkNm3_X = CInt(strData(16))
-			.mintchkNm3_Y = CInt(strData(C_F設定))
+			.mintchkNm3_Y = CInt(strData(17))
 			.mstrchkNm3 = strData(18)
 			.mblnchkNm4Flag = CBool(strData(19))
 			.mintchkNm4_X = CInt(strData(20))
@@ -356,14 +356,14 @@ Partial Public Class mFrmMT2162B
 			.mblnchkNm1Flag = CBool(strData(7))
 			.mintchkNm1_X = CInt(strData(8))
 			.mintchkNm1_Y = CInt(strData(9))
-			.mstrchkNm1 = strData(C_得意先)
-			.mblnchkNm2Flag = CBool(strData(C_担当者))
+			.mstrchkNm1 = strData(10)
+			.mblnchkNm2Flag = CBool(strData(11))
 			.mintchkNm2_X = CInt(strData(12))
 			.mintchkNm2_Y = CInt(strData(13))
-			.mstrchkNm2 = strData(C_レポート)
-			.mblnchkNm3Flag = CBool(strData(C_レジ))
+			.mstrchkNm2 = strData(14)
+			.mblnchkNm3Flag = CBool(strData(15))
 			.mintchkNm3_X = CInt(strData(16))
-			.mintchkNm3_Y = CInt(strData(C_F設定))
+			.mintchkNm3_Y = CInt(strData(17))
 			.mstrchkNm3 = strData(18)
 			.mblnchkNm4Flag = CBool(strData(19))
 			.mintchkNm4_X = CInt(strData(20))

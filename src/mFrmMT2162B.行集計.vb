@@ -217,10 +217,7 @@ Partial Public Class mFrmMT2162B
 
 
             Case 11, 12
-                ' Here the forward code is whatever C_担当者 holds, not a literal. If it matches
-                ' neither 11 nor 12, both codes take the inverted branch. The same holds for C_レジ
-                ' with 15/16 and C_F設定 with 17/18.
-                If CInt(dROW("GITEMKUBN")) = C_担当者 Then
+                If CInt(dROW("GITEMKUBN")) = 11 Then
                     If CDec(dROW("GDATA1")) >= 0 Then
                         gItemData.decTen_2_Kai = gItemData.decTen_2_Kai + 1
                     Else
@@ -253,8 +250,7 @@ Partial Public Class mFrmMT2162B
                 gItemData.decTen_3_Kin = dROW("GDATA1")
 
             Case 15, 16
-                ' The forward code comes from C_レジ; see the note on the 11/12 pair.
-                If CInt(dROW("GITEMKUBN")) = C_レジ Then
+                If CInt(dROW("GITEMKUBN")) = 15 Then
                     If CDec(dROW("GDATA1")) >= 0 Then
                         gItemData.decTen_4_Kai = gItemData.decTen_4_Kai + 1
                     Else
@@ -270,8 +266,7 @@ Partial Public Class mFrmMT2162B
                 gItemData.decTen_4_Kin = dROW("GDATA1")
 
             Case 17, 18
-                ' The forward code comes from C_F設定; see the note on the 11/12 pair.
-                If CInt(dROW("GITEMKUBN")) = C_F設定 Then
+                If CInt(dROW("GITEMKUBN")) = 17 Then
                     If CDec(dROW("GDATA1")) >= 0 Then
                         gItemData.decTen_5_Kai = gItemData.decTen_5_Kai + 1
                     Else
