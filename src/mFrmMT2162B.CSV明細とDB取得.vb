@@ -40,32 +40,14 @@ Partial Public Class mFrmMT2162B
 
         ' This writes one CSV line per row of gdtbMain, in table order. Total rows are recognized
         ' by TENPO 99999 and REGNO 9999.
-        Dim intMaxCol As Integer
-        Dim dtb As DataTable
         Dim drw As DataRow
         Dim strWrite_Line As String
-        Dim strName As String
-        Dim intWrite_Pt As Integer
-        Dim decUri_Gokei_1 As Decimal
-        Dim decUri_Gokei_2 As Decimal '2016/02/05 ADD
-        Dim decUriNymFk As Decimal '2016/02/05 ADD
-        Dim decUriFk As Decimal '2016/02/05 ADD
-        Dim decUri As Decimal
+        Dim decNyk_Gokei As Decimal
+        Dim decSyk_Gokei As Decimal '2016/02/05 ADD
 
         Dim intRowCo As Integer = 0     'Ver1.02
-        Dim strTaxirituKBN As String
-        Dim decSyohizei_kin As Decimal
-        Dim lngOut_Tax_Sotozei As Long
-        Dim decTotalKyaku As Decimal
-        Dim decTotalKosu As Decimal
+        Dim decZeinuki As Decimal
 
-
-        intMaxCol = gdtbMain.Columns.Count
-        decUri_Gokei_1 = 0
-        decUri_Gokei_2 = 0 '2016/02/05 ADD
-        decUriNymFk = 0 '2016/02/05 ADD
-        decUriFk = 0 '2016/02/05 ADD
-        decUri = 0
 
         ' The progress bar maximum is the row count, and the current count starts at 0 before the
         ' loop.
@@ -223,13 +205,13 @@ Partial Public Class mFrmMT2162B
             strWrite_Line = strWrite_Line & Format(drw("ZAI_291_KIN"), "0") & ","
 
             '入金額　小計額
-            decUri_Gokei_1 = CDec(drw("NYK_1_KIN")) + CDec(drw("NYK_2_KIN")) + CDec(drw("NYK_3_KIN")) + CDec(drw("NYK_4_KIN")) + CDec(drw("NYK_5_KIN")) + CDec(drw("NYK_6_KIN")) + CDec(drw("NYK_7_KIN")) + CDec(drw("NYK_8_KIN")) + CDec(drw("NYK_9_KIN")) + CDec(drw("NYK_10_KIN"))
+            decNyk_Gokei = CDec(drw("NYK_1_KIN")) + CDec(drw("NYK_2_KIN")) + CDec(drw("NYK_3_KIN")) + CDec(drw("NYK_4_KIN")) + CDec(drw("NYK_5_KIN")) + CDec(drw("NYK_6_KIN")) + CDec(drw("NYK_7_KIN")) + CDec(drw("NYK_8_KIN")) + CDec(drw("NYK_9_KIN")) + CDec(drw("NYK_10_KIN"))
             '出金額　小計額
-            decUri_Gokei_2 = CDec(drw("SYK_1_KIN")) + CDec(drw("SYK_2_KIN")) + CDec(drw("SYK_3_KIN")) + CDec(drw("SYK_4_KIN")) + CDec(drw("SYK_5_KIN")) + CDec(drw("SYK_6_KIN")) + CDec(drw("SYK_7_KIN")) + CDec(drw("SYK_8_KIN")) + CDec(drw("SYK_9_KIN")) + CDec(drw("SYK_10_KIN"))
+            decSyk_Gokei = CDec(drw("SYK_1_KIN")) + CDec(drw("SYK_2_KIN")) + CDec(drw("SYK_3_KIN")) + CDec(drw("SYK_4_KIN")) + CDec(drw("SYK_5_KIN")) + CDec(drw("SYK_6_KIN")) + CDec(drw("SYK_7_KIN")) + CDec(drw("SYK_8_KIN")) + CDec(drw("SYK_9_KIN")) + CDec(drw("SYK_10_KIN"))
             ' This is TEN_1_KIN plus ZAI_30_KIN plus the ten NYK amounts, minus the ten SYK
             ' amounts, printed without decimals. For example, 10000 + 500 + 3000 - 1200 = 12300.
             ' Every one of these columns must be non-null, because CDec throws on DBNull.
-            strWrite_Line = strWrite_Line & Format((CDec(drw("TEN_1_KIN")) + CDec(drw("ZAI_30_KIN"))) + decUri_Gokei_1 - decUri_Gokei_2, "0") & ","
+            strWrite_Line = strWrite_Line & Format((CDec(drw("TEN_1_KIN")) + CDec(drw("ZAI_30_KIN"))) + decNyk_Gokei - decSyk_Gokei, "0") & ","
             '前日在庫額
             strWrite_Line = strWrite_Line & drw("ZAI_K_KIN").ToString & ","
             '前日現金額
@@ -288,11 +270,10 @@ Partial Public Class mFrmMT2162B
             strWrite_Line = strWrite_Line & drw("VAT_N_TAXABLE_TAX").ToString & ","
             strWrite_Line = strWrite_Line & drw("VAT_N_TAXABLE_URIS").ToString & ","
             '外税額の計算も行う
-            decSyohizei_kin = 0
             ' This sum is written as a column and is also the numerator for both averages below.
             ' For example, 80000 + 20000 = 100000.
-            decSyohizei_kin = CDec(drw("VAT_T_TAXABLE_URI")) + CDec(drw("VAT_N_TAXABLE_URI"))
-            strWrite_Line = strWrite_Line & decSyohizei_kin.ToString & ","
+            decZeinuki = CDec(drw("VAT_T_TAXABLE_URI")) + CDec(drw("VAT_N_TAXABLE_URI"))
+            strWrite_Line = strWrite_Line & decZeinuki.ToString & ","
 
 
             '客数、客数内在庫確認分
@@ -304,19 +285,19 @@ Partial Public Class mFrmMT2162B
             '客単価、点単価
             '客単価 = 外税額の計算を正味客数で割る。
             '点単価 = 外税額の計算を点数で割る。
-            If decSyohizei_kin = 0 Or CDec(drw("PDC_KYAKU")) = 0 Then     'Ver1.02
+            If decZeinuki = 0 Or CDec(drw("PDC_KYAKU")) = 0 Then     'Ver1.02
                 strWrite_Line = strWrite_Line & "0" & ","       'Ver1.02
             Else
                 '小数点以下切り捨て.'Ver1.02
-                strWrite_Line = strWrite_Line & Fix(decSyohizei_kin / CDec(drw("PDC_KYAKU"))).ToString & ","
+                strWrite_Line = strWrite_Line & Fix(decZeinuki / CDec(drw("PDC_KYAKU"))).ToString & ","
             End If
             ' The same rule applies per item, using PDC_KOSU as the divisor. For example, 12345 /
             ' 10 prints 1234.
-            If decSyohizei_kin = 0 Or CDec(drw("PDC_KOSU")) = 0 Then      'Ver1.02
+            If decZeinuki = 0 Or CDec(drw("PDC_KOSU")) = 0 Then      'Ver1.02
                 strWrite_Line = strWrite_Line & "0" & ","       'Ver1.02
             Else
                 '小数点以下切り捨て.'Ver1.02
-                strWrite_Line = strWrite_Line & Fix(decSyohizei_kin / CDec(drw("PDC_KOSU"))).ToString & ","
+                strWrite_Line = strWrite_Line & Fix(decZeinuki / CDec(drw("PDC_KOSU"))).ToString & ","
             End If
 
             'ポイント設定------
@@ -372,9 +353,7 @@ Partial Public Class mFrmMT2162B
         Dim strSort As String
         Dim dvw As DataView
         Dim drw As DataRowView
-        Dim i As Integer
 
-        Dim strSql As String
         Dim objbldSql As System.Text.StringBuilder
 
         strSort = "GTENPO , GREGNO " '昇順
@@ -389,7 +368,6 @@ Partial Public Class mFrmMT2162B
 
             '------大量データ（18万行以上）対応用
             If split Then
-                strSql = ""
                 objbldSql = New System.Text.StringBuilder
 
                 ' ROWNUM is numbered in the inner query so that the outer WHERE can filter on it.

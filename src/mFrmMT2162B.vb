@@ -221,22 +221,22 @@ Partial Public Class mFrmMT2162B
 
         ' All helpers and the print-range dialog share the same common object, so settings and the
         ' system date read through it are seen everywhere.
-        gobjTenpo.mobjcommDB() = gobjCommDB
-        gobjDbnri.mobjcommDB() = gobjCommDB
-        gobjBunri.mobjcommDB() = gobjCommDB
-        gobjBumon.mobjcommDB() = gobjCommDB
-        gobjTanto.mobjcommDB() = gobjCommDB
-        gobjSiire.mobjcommDB() = gobjCommDB
-        gobjMaker.mobjcommDB() = gobjCommDB
-        gobjRegmf.mobjcommDB() = gobjCommDB
-        gobjSystm.mobjcommDB() = gobjCommDB
-        gobjSyohn.mobjcommDB() = gobjCommDB
-        gobjKmf.mobjcommDB() = gobjCommDB
-        gobjClass.mobjcommDB() = gobjCommDB
-        gobjSname.mobjcommDB() = gobjCommDB
-        gobjEigyo.mobjcommDB() = gobjCommDB
+        gobjTenpo.mobjcommDB = gobjCommDB
+        gobjDbnri.mobjcommDB = gobjCommDB
+        gobjBunri.mobjcommDB = gobjCommDB
+        gobjBumon.mobjcommDB = gobjCommDB
+        gobjTanto.mobjcommDB = gobjCommDB
+        gobjSiire.mobjcommDB = gobjCommDB
+        gobjMaker.mobjcommDB = gobjCommDB
+        gobjRegmf.mobjcommDB = gobjCommDB
+        gobjSystm.mobjcommDB = gobjCommDB
+        gobjSyohn.mobjcommDB = gobjCommDB
+        gobjKmf.mobjcommDB = gobjCommDB
+        gobjClass.mobjcommDB = gobjCommDB
+        gobjSname.mobjcommDB = gobjCommDB
+        gobjEigyo.mobjcommDB = gobjCommDB
 
-        gFrmプリント範囲.gobjCommDB() = gobjCommDB
+        gFrmプリント範囲.gobjCommDB = gobjCommDB
 
 
         '初期処理

@@ -43,8 +43,8 @@ Partial Public Class mFrmMT2162B
 
             Else
                 '値引き内金額取得
-                gItemData.decUri_Nebik_1_Kai = (dROW("NEBIK_KAI"))
-                gItemData.decUri_Nebik_1_Kin = (dROW("NEBIK")) '値引き1
+                gItemData.decUri_Nebik_1_Kai = dROW("NEBIK_KAI")
+                gItemData.decUri_Nebik_1_Kin = dROW("NEBIK") '値引き1
 
             End If
 
@@ -64,8 +64,8 @@ Partial Public Class mFrmMT2162B
 
             Else
                 '値引き内金額取得
-                gItemData.decUri_Nebik_2_Kai = (dROW("NEBIK_KAI"))
-                gItemData.decUri_Nebik_2_Kin = (dROW("NEBIK")) '値引き2
+                gItemData.decUri_Nebik_2_Kai = dROW("NEBIK_KAI")
+                gItemData.decUri_Nebik_2_Kin = dROW("NEBIK") '値引き2
 
             End If
 
@@ -84,8 +84,8 @@ Partial Public Class mFrmMT2162B
                 gItemData.decUri_Nebik_3_Kin = 0
             Else
                 '値引き内金額取得
-                gItemData.decUri_Nebik_3_Kai = (dROW("NEBIK_KAI"))
-                gItemData.decUri_Nebik_3_Kin = (dROW("NEBIK")) '値引き3
+                gItemData.decUri_Nebik_3_Kai = dROW("NEBIK_KAI")
+                gItemData.decUri_Nebik_3_Kin = dROW("NEBIK") '値引き3
 
             End If
 
@@ -102,8 +102,8 @@ Partial Public Class mFrmMT2162B
                 gItemData.decUri_Nebik_4_Kin = 0
             Else
                 '値引き内金額取得
-                gItemData.decUri_Nebik_4_Kai = (dROW("NEBIK_KAI"))
-                gItemData.decUri_Nebik_4_Kin = (dROW("NEBIK")) '値引き4
+                gItemData.decUri_Nebik_4_Kai = dROW("NEBIK_KAI")
+                gItemData.decUri_Nebik_4_Kin = dROW("NEBIK") '値引き4
 
             End If
 
@@ -121,8 +121,8 @@ Partial Public Class mFrmMT2162B
                 gItemData.decUri_Nebik_S_Kin = 0
             Else
                 '値引き内金額取得
-                gItemData.decUri_Nebik_S_Kai = (dROW("NEBIK_KAI"))
-                gItemData.decUri_Nebik_S_Kin = (dROW("NEBIK")) '値引きs
+                gItemData.decUri_Nebik_S_Kai = dROW("NEBIK_KAI")
+                gItemData.decUri_Nebik_S_Kin = dROW("NEBIK") '値引きs
 
             End If
             '---------------------------------------------------------------------
@@ -513,8 +513,6 @@ Partial Public Class mFrmMT2162B
             End Select
         End With
 
-        e = 0
-
     End Sub
 
     '
@@ -804,7 +802,6 @@ Partial Public Class mFrmMT2162B
     '
     Private Function subPDFFile_Out() As Integer
 
-        Dim strFileName As String
         Dim intStatus As Integer
 
 
@@ -821,8 +818,6 @@ Partial Public Class mFrmMT2162B
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         '拡張子に小文字と大文字対応するため対応 20120517 End
         gobjCommDB.pfcCSV_Write_Main()
-        'データ書出し先ファイル名格納
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
         intStatus = gobjCommDB.mintCSV_Write_Status
         ' Each status shows its own message: 0 means no file name, 1 means cancel, 2 means the
         ' name already exists, and any other value means the file was written. The status is also
@@ -878,83 +873,57 @@ Partial Public Class mFrmMT2162B
         ' Every column defaults to 0, so new gdtbMain rows start with zero counts and amounts.
         ' Columns.Add throws DuplicateNameException if this runs twice on the same table.
         gdtbMain.Columns.Add("URI_TOTAL_URI_KAI", GetType(Decimal))
-        Dim colColumn1 As DataColumn = gdtbMain.Columns("URI_TOTAL_URI_KAI")
-        colColumn1.DefaultValue = 0
+        gdtbMain.Columns("URI_TOTAL_URI_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_TOTAL_URI_KIN", GetType(Decimal))
-        Dim colColumn2 As DataColumn = gdtbMain.Columns("URI_TOTAL_URI_KIN")
-        colColumn2.DefaultValue = 0
+        gdtbMain.Columns("URI_TOTAL_URI_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_HENPIN_KAI", GetType(Decimal))
-        Dim colColumn3 As DataColumn = gdtbMain.Columns("URI_HENPIN_KAI")
-        colColumn3.DefaultValue = 0
+        gdtbMain.Columns("URI_HENPIN_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_HENPIN_KIN", GetType(Decimal))
-        Dim colColumn4 As DataColumn = gdtbMain.Columns("URI_HENPIN_KIN")
-        colColumn4.DefaultValue = 0
+        gdtbMain.Columns("URI_HENPIN_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_1_KAI", GetType(Decimal))
-        Dim colColumn5 As DataColumn = gdtbMain.Columns("URI_NEBIK_1_KAI")
-        colColumn5.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_1_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_1_KIN", GetType(Decimal))
-        Dim colColumn6 As DataColumn = gdtbMain.Columns("URI_NEBIK_1_KIN")
-        colColumn6.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_1_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_2_KAI", GetType(Decimal))
-        Dim colColumn7 As DataColumn = gdtbMain.Columns("URI_NEBIK_2_KAI")
-        colColumn7.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_2_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_2_KIN", GetType(Decimal))
-        Dim colColumn8 As DataColumn = gdtbMain.Columns("URI_NEBIK_2_KIN")
-        colColumn8.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_2_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_3_KAI", GetType(Decimal))
-        Dim colColumn9 As DataColumn = gdtbMain.Columns("URI_NEBIK_3_KAI")
-        colColumn9.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_3_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_3_KIN", GetType(Decimal))
-        Dim colColumn10 As DataColumn = gdtbMain.Columns("URI_NEBIK_3_KIN")
-        colColumn10.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_3_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_4_KAI", GetType(Decimal))
-        Dim colColumn11 As DataColumn = gdtbMain.Columns("URI_NEBIK_4_KAI")
-        colColumn11.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_4_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_4_KIN", GetType(Decimal))
-        Dim colColumn12 As DataColumn = gdtbMain.Columns("URI_NEBIK_4_KIN")
-        colColumn12.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_4_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_S_KAI", GetType(Decimal))
-        Dim colColumn13 As DataColumn = gdtbMain.Columns("URI_NEBIK_S_KAI")
-        colColumn13.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_S_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_NEBIK_S_KIN", GetType(Decimal))
-        Dim colColumn14 As DataColumn = gdtbMain.Columns("URI_NEBIK_S_KIN")
-        colColumn14.DefaultValue = 0
+        gdtbMain.Columns("URI_NEBIK_S_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_1_KAI", GetType(Decimal))
-        Dim colColumn15 As DataColumn = gdtbMain.Columns("URI_SNEBIK_1_KAI")
-        colColumn15.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_1_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_1_KIN", GetType(Decimal))
-        Dim colColumn16 As DataColumn = gdtbMain.Columns("URI_SNEBIK_1_KIN")
-        colColumn16.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_1_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_2_KAI", GetType(Decimal))
-        Dim colColumn17 As DataColumn = gdtbMain.Columns("URI_SNEBIK_2_KAI")
-        colColumn17.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_2_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_2_KIN", GetType(Decimal))
-        Dim colColumn18 As DataColumn = gdtbMain.Columns("URI_SNEBIK_2_KIN")
-        colColumn18.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_2_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_3_KAI", GetType(Decimal))
-        Dim colColumn19 As DataColumn = gdtbMain.Columns("URI_SNEBIK_3_KAI")
-        colColumn19.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_3_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_3_KIN", GetType(Decimal))
-        Dim colColumn20 As DataColumn = gdtbMain.Columns("URI_SNEBIK_3_KIN")
-        colColumn20.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_3_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_4_KAI", GetType(Decimal))
-        Dim colColumn21 As DataColumn = gdtbMain.Columns("URI_SNEBIK_4_KAI")
-        colColumn21.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_4_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_4_KIN", GetType(Decimal))
-        Dim colColumn22 As DataColumn = gdtbMain.Columns("URI_SNEBIK_4_KIN")
-        colColumn22.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_4_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_S_KAI", GetType(Decimal))
-        Dim colColumn23 As DataColumn = gdtbMain.Columns("URI_SNEBIK_S_KAI")
-        colColumn23.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_S_KAI").DefaultValue = 0
         gdtbMain.Columns.Add("URI_SNEBIK_S_KIN", GetType(Decimal))
-        Dim colColumn24 As DataColumn = gdtbMain.Columns("URI_SNEBIK_S_KIN")
-        colColumn24.DefaultValue = 0
+        gdtbMain.Columns("URI_SNEBIK_S_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_J_URI_KIN", GetType(Decimal))
-        Dim colColumn25 As DataColumn = gdtbMain.Columns("URI_J_URI_KIN")
-        colColumn25.DefaultValue = 0
+        gdtbMain.Columns("URI_J_URI_KIN").DefaultValue = 0
         gdtbMain.Columns.Add("URI_VAT_KIN", GetType(Decimal))
-        Dim colColumn27 As DataColumn = gdtbMain.Columns("URI_VAT_KIN")
-        colColumn27.DefaultValue = 0
+        gdtbMain.Columns("URI_VAT_KIN").DefaultValue = 0
     End Sub
     '2013/08/02 追加分End
 

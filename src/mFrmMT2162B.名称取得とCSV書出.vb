@@ -37,28 +37,26 @@ Partial Public Class mFrmMT2162B
     '***************************************************************************************
     Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
 
-        Dim index As Integer = intI
-
         ' strData(0) is never read. The array needs at least 19 elements (indexes 1 to 18). A
         ' non-numeric value in a numeric column makes CInt or CLng throw.
-        gudt項目Data(index).mstrName = strData(1)                                               '項目名
-        gudt項目Data(index).mintFlag = CInt(strData(2))                                         '表示中フラグ
-        gudt項目Data(index).mintKey = CInt(strData(3))                                          'キー項目
-        gudt項目Data(index).mintPosX = CInt(strData(4))
-        gudt項目Data(index).mintPosY = CInt(strData(5))
-        gudt項目Data(index).mintIndex = CInt(strData(6))
-        gudt項目Data(index).mintTabStop = CInt(strData(7))                                      'TABストップ
-        gudt項目Data(index).mintHome = CInt(strData(8))                                         '起動画面
-        gudt項目Data(index).mintOrder = CInt(strData(9))                                        '印字順序
-        gudt項目Data(index).mintNoteFlag = CInt(strData(10))                              'マスタ存在チェック
-        gudt項目Data(index).mstrNoteContents = CStr(strData(11))                          '適合マスタ名称
-        gudt項目Data(index).mintToTxtFlag = CInt(strData(12))
-        gudt項目Data(index).mlngInitFrom = CLng(strData(13))                                    '初期値From
-        gudt項目Data(index).mlngInitTo = CLng(strData(14))                              '初期値To
-        gudt項目Data(index).mintNnsMaxByte = CInt(strData(15))                              '最大バイト数
-        gudt項目Data(index).mintCopyFlag = CInt(strData(16))                                    'Copy機能({0：コピー項目対象外 1：コピー項目対象 }
-        gudt項目Data(index).mstrMemo1 = CStr(strData(17))                                  '備考1(リスト用)
-        gudt項目Data(index).mstrMemo2 = CStr(strData(18))                                       '備考2
+        gudt項目Data(intI).mstrName = strData(1)                                               '項目名
+        gudt項目Data(intI).mintFlag = CInt(strData(2))                                         '表示中フラグ
+        gudt項目Data(intI).mintKey = CInt(strData(3))                                          'キー項目
+        gudt項目Data(intI).mintPosX = CInt(strData(4))
+        gudt項目Data(intI).mintPosY = CInt(strData(5))
+        gudt項目Data(intI).mintIndex = CInt(strData(6))
+        gudt項目Data(intI).mintTabStop = CInt(strData(7))                                      'TABストップ
+        gudt項目Data(intI).mintHome = CInt(strData(8))                                         '起動画面
+        gudt項目Data(intI).mintOrder = CInt(strData(9))                                        '印字順序
+        gudt項目Data(intI).mintNoteFlag = CInt(strData(10))                                    'マスタ存在チェック
+        gudt項目Data(intI).mstrNoteContents = strData(11)                                      '適合マスタ名称
+        gudt項目Data(intI).mintToTxtFlag = CInt(strData(12))
+        gudt項目Data(intI).mlngInitFrom = CLng(strData(13))                                    '初期値From
+        gudt項目Data(intI).mlngInitTo = CLng(strData(14))                                      '初期値To
+        gudt項目Data(intI).mintNnsMaxByte = CInt(strData(15))                                  '最大バイト数
+        gudt項目Data(intI).mintCopyFlag = CInt(strData(16))                                    'Copy機能({0：コピー項目対象外 1：コピー項目対象 }
+        gudt項目Data(intI).mstrMemo1 = strData(17)                                             '備考1(リスト用)
+        gudt項目Data(intI).mstrMemo2 = strData(18)                                             '備考2
 
     End Sub
 
@@ -74,7 +72,6 @@ Partial Public Class mFrmMT2162B
     '///////////////////////////////////////////////////////////////////////////////////
     Private Sub subGetSnameNM()
         Dim key(1) As DataColumn
-        Dim w_strSnameNM As String = ""
 
         Call open_db_mate()
 
@@ -131,7 +128,6 @@ Partial Public Class mFrmMT2162B
     '備考       : 
     '*********************************************************************************
     Public Sub sub4半期ﾃﾞｰﾀ取得()
-        Dim intSakiKb As Integer = 0
 
         With gFrmプリント範囲
 
@@ -172,9 +168,6 @@ Partial Public Class mFrmMT2162B
     '備考       : 
     '*********************************************************************************
     Private Sub subＣＳＶ書出処理()
-        Dim strCSV_File_Path As String '出力先ファイルPATH
-        Dim intFunc_Wite_Rtn As Integer '出力関数 戻り値
-
         With gFrmプリント範囲.CntFP
 
             ' If message 26 cannot be fetched, the status area shows its previous text again.
@@ -200,11 +193,8 @@ Partial Public Class mFrmMT2162B
 
         'CSVファイル出力パスの取得
         gobjCommDB.pfcCSV_Write_Main()
-        ' Both values are read only after pfcCSV_Write_Main has finished the save dialog.
-        strCSV_File_Path = gobjCommDB.mstrCSV_Write_File_Name
-        intFunc_Wite_Rtn = gobjCommDB.mintCSV_Write_Status
 
-        Select Case intFunc_Wite_Rtn
+        Select Case gobjCommDB.mintCSV_Write_Status
             Case 0 ' ファイル出力成功？
                 If fncCSV_Write_Head() = True Then
                     If fncCSV_Write_Item() = True Then
