@@ -346,7 +346,7 @@ Partial Public Class mFrmMT2162B
     '           intType＝２　:　値引売上テーブル
     '================================================================================
     Public Sub subDBﾃﾞｰﾀ取得(ByVal intType As Integer, Optional ByVal split As Boolean = False)
-        ' This builds the query, loads the rows and replaces mdtb取得ﾃﾞｰﾀ and mudtOutTable_1 with a
+        ' This builds the query, loads the rows and replaces mdtb取得ﾃﾞｰﾀ and mdtbOutTable_1 with a
         ' copy sorted by store and register. intType 1 is the basic sales query, and only that
         ' type can be split into row ranges.
         Dim dtb As DataTable
@@ -434,7 +434,7 @@ Partial Public Class mFrmMT2162B
         'Insert文作成のためグローバル変数に格納
         mdtb取得ﾃﾞｰﾀ = dtb
         ' After this line, both fields refer to the same table.
-        mudtOutTable_1 = dtb   'mudtOutTable_1：データソース
+        mdtbOutTable_1 = dtb   'mdtbOutTable_1：データソース
         mdtb取得ﾃﾞｰﾀ.Dispose()
 
     End Sub

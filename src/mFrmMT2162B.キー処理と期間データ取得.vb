@@ -148,10 +148,10 @@ Partial Public Class mFrmMT2162B
 
         ' The row count is read once before the loop. Each row is then added at up to three
         ' levels, depending on gblnItemRegno, gblnItemTenpo and gblnAllTenpo.
-        intRowCo = mudtOutTable_1.Rows.Count
+        intRowCo = mdtbOutTable_1.Rows.Count
 
         For intIndex = 0 To intRowCo - 1
-            subRowData_Syori_Nebik(mudtOutTable_1.Rows(intIndex))
+            subRowData_Syori_Nebik(mdtbOutTable_1.Rows(intIndex))
         Next intIndex
 
     End Sub
@@ -595,7 +595,7 @@ Partial Public Class mFrmMT2162B
                 subdtbData_To_dtbMain_Syori()
 
                 '2013/08/02 保留対応 START
-                mdecRec_Cnt = mdecRec_Cnt + mudtOutTable_1.Rows.Count
+                mdecRec_Cnt = mdecRec_Cnt + mdtbOutTable_1.Rows.Count
 
 
                 ' The window moves forward by SPLIT_SPAN each pass. The first pass covers 1 to
@@ -649,7 +649,7 @@ Partial Public Class mFrmMT2162B
             subdtbData_To_dtbMain_Syori()
 
             '2013/08/02 保留対応 START
-            mdecRec_Cnt = mdecRec_Cnt + mudtOutTable_1.Rows.Count
+            mdecRec_Cnt = mdecRec_Cnt + mdtbOutTable_1.Rows.Count
 
             '-------------------------------------------------------------------------
             .CntFP.mcntFPintPbar(1) = 5 '終了時のバー設定
@@ -690,7 +690,7 @@ Partial Public Class mFrmMT2162B
             subdtbData_To_dtbMain_Syori()
 
             '2013/08/02 保留対応 START
-            mdecRec_Cnt = mdecRec_Cnt + mudtOutTable_1.Rows.Count
+            mdecRec_Cnt = mdecRec_Cnt + mdtbOutTable_1.Rows.Count
 
             '-------------------------------------------------------------------------
             .CntFP.mcntFPintPbar(1) = 5 '終了時のバー設定
@@ -737,7 +737,7 @@ Partial Public Class mFrmMT2162B
                 subdtbData_To_dtbMain_Syori()
 
                 '2013/08/02 保留対応 START
-                mdecRec_Cnt = mdecRec_Cnt + mudtOutTable_1.Rows.Count
+                mdecRec_Cnt = mdecRec_Cnt + mdtbOutTable_1.Rows.Count
 
                 mintSplitFrom = mintSplitFrom + SPLIT_SPAN
                 mintSplitTo = mintSplitTo + SPLIT_SPAN
@@ -783,7 +783,7 @@ Partial Public Class mFrmMT2162B
             subdtbData_To_dtbMain_Syori()
 
             '2013/08/02 保留対応 START
-            mdecRec_Cnt = mdecRec_Cnt + mudtOutTable_1.Rows.Count
+            mdecRec_Cnt = mdecRec_Cnt + mdtbOutTable_1.Rows.Count
 
 
             '-------------------------------------------------------------------------

@@ -118,19 +118,19 @@ Partial Public Class mFrmMT2162B
     End Sub
 
     ''' <summary>
-    ''' Hands each row of mudtOutTable_1 to subRowData_Syori in table order; an empty table makes no
+    ''' Hands each row of mdtbOutTable_1 to subRowData_Syori in table order; an empty table makes no
     ''' calls, and the table must be set first.
     ''' </summary>
     Private Sub subdtbData_To_dtbMain_Syori()
         Dim i As Integer
 
         '----- 外側のデータテーブルに行データをセットする
-        For i = 0 To mudtOutTable_1.Rows.Count - 1
+        For i = 0 To mdtbOutTable_1.Rows.Count - 1
             ' Both flags are reset before every row, so each call of subRowData_Syori starts with
             ' them at 0.
             mintInitFlag = 0
             mintInitFlag_Sub = 0
-            subRowData_Syori(mudtOutTable_1.Rows(i))
+            subRowData_Syori(mdtbOutTable_1.Rows(i))
         Next i
 
     End Sub

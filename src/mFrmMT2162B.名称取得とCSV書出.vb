@@ -19,7 +19,7 @@ Partial Public Class mFrmMT2162B
     'CSV出力処理
 
     Private mcmdMate As New OracleCommand()          'の条件に従い検索結果を取得する
-    Private mudtOutTable_1 As New DataTable          '伝票集計　出力用テーブル
+    Private mdtbOutTable_1 As New DataTable          '伝票集計　出力用テーブル
 
     Private mintInitFlag As Integer = 0
     Private mintInitFlag_Sub As Integer = 0
@@ -154,7 +154,7 @@ Partial Public Class mFrmMT2162B
 
             ' The count is added to the running total and never reset here, so a second call
             ' counts the same rows again.
-            mdecRec_Cnt = mdecRec_Cnt + mudtOutTable_1.Rows.Count
+            mdecRec_Cnt = mdecRec_Cnt + mdtbOutTable_1.Rows.Count
 
             .CntFP.mcntFPintPbar(1) = 5
             .CntFP.cntsubFP_Disp(6)
